@@ -115,8 +115,10 @@ Public Class frmMain
     End Sub
 
     Private Sub SortColumns(arrColumnNames As String())
+        ' Each column in turn is moved to the end: under Mono, setting DisplayIndex = x leaves a
+        ' column behind an earlier-generated one that already holds x.
         For x = 0 To arrColumnNames.Count
-            If x < dgOrders.Columns.Count Then dgOrders.Columns(arrColumnNames(x)).DisplayIndex = x
+            If x < dgOrders.Columns.Count Then dgOrders.Columns(arrColumnNames(x)).DisplayIndex = dgOrders.Columns.Count - 1
         Next
     End Sub
 

@@ -17,6 +17,8 @@ Public NotInheritable Class frmSplashScreen
         timClose.Stop()
 
         Dim oFrmMain As New frmMain
+        ' The splash is the application's main form, so closing it when frmMain closes ends the program.
+        AddHandler oFrmMain.FormClosed, Sub() Me.Close()
         oFrmMain.Show()
         Me.Hide()
     End Sub
