@@ -22,26 +22,31 @@ Public MustInherit Class TestBase
     End Function
 
     Protected Shared Function OpenForm(Of T As Form)() As T
-        Return Application.OpenForms.OfType(Of T)().FirstOrDefault()
+        Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
     End Function
 
     ''' <summary>
-    ''' Clicks an item that opens a modal dialog, and runs subDialog on the dialog from inside its
-    ''' message loop.
+    ''' Clicks an item that opens a modal dialog and runs subDialog on the dialog from inside its
+    ''' message loop; a dialog still open 5 s later is closed and fails the test.
     ''' </summary>
     Protected Shared Sub WithDialog(Of T As Form)(subClick As Action, subDialog As Action(Of T))
-        Dim tmrDialog As New Timer With {.Interval = 100}
+        Dim tmrDialog As New Timer With {.Interval = 100}, intTicksAfter As Integer = -1
         Dim exFailure As Exception = Nothing
         AddHandler tmrDialog.Tick, Sub()
                                        Dim fDialog = OpenForm(Of T)()
-                                       If fDialog Is Nothing OrElse Not fDialog.Visible Then Return
-                                       tmrDialog.Stop()
-                                       Try
-                                           subDialog(fDialog)
-                                       Catch ex As Exception
-                                           exFailure = ex
+                                       If fDialog Is Nothing Then Return
+                                       intTicksAfter += 1
+                                       If intTicksAfter = 50 Then
+                                           exFailure = New Exception(GetType(T).Name & " did not close")
                                            fDialog.Close()
-                                       End Try
+                                       ElseIf intTicksAfter = 0 Then
+                                           Try
+                                               subDialog(fDialog)
+                                           Catch ex As Exception
+                                               exFailure = ex
+                                               fDialog.Close()
+                                           End Try
+                                       End If
                                    End Sub
         tmrDialog.Start()
         subClick()
