@@ -106,10 +106,10 @@ Public Class frmMain
     Private Sub SearchList(strSearch As String)
         Select Case SearchingMethod
             Case SearchType.Purchase
-                dgOrders.DataSource = Search(strSearch, NameOf(PurchaseOrder.PurchaseOrderNo), PurchaseOrders)
+                dgOrders.DataSource = New BindingSource(Search(strSearch, NameOf(PurchaseOrder.PurchaseOrderNo), PurchaseOrders), "")
                 SortColumns(m_arrPurchaseOrderColumns)
             Case SearchType.Sales
-                dgOrders.DataSource = Search(strSearch, NameOf(SalesOrder.SalesOrderNumber), SalesOrders)
+                dgOrders.DataSource = New BindingSource(Search(strSearch, NameOf(SalesOrder.SalesOrderNumber), SalesOrders), "")
                 SortColumns(m_arrSalesOrderColumns)
         End Select
     End Sub

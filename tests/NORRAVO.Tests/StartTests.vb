@@ -3,8 +3,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub SplashOpensMainAndClosingMainClosesSplash()
-        Dim fSplash As New frmSplashScreen
-        fSplash.Show()
+        Dim fSplash = ShowForm(Of frmSplashScreen)()
         Assert.Equal("Label Printer", fSplash.lblProduct.Text)
         Assert.True(PumpUntil(Function() OpenForm(Of frmMain)() IsNot Nothing, 6))
         Dim fMain = OpenForm(Of frmMain)()
@@ -21,8 +20,7 @@ Public Class BuildTests
 
     <Fact>
     Public Sub HelpAboutShowsProductInfoAndOKCloses()
-        Using fMain As New frmMain
-            fMain.Show()
+        Using fMain = ShowForm(Of frmMain)()
             WithDialog(Of frmAbout)(Sub() fMain.tsmAbout.PerformClick(),
                                     Sub(fAbout)
                                         Assert.Equal("Label Printer", fAbout.lblProductName.Text)
