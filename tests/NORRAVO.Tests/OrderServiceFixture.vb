@@ -1,6 +1,6 @@
 ''' <summary>
-''' Runs the order service stand-in on a free port of this machine and points the program's
-''' ApiUrl and ApiKey settings at it.
+''' Runs the order service stand-in on a free port of this machine; the test classes point the
+''' program's ApiUrl and ApiKey settings at it.
 ''' </summary>
 Public Class OrderServiceFixture
     Implements IDisposable
@@ -15,8 +15,6 @@ Public Class OrderServiceFixture
         tlFree.Stop()
         m_osService = New Global.OrderService.OrderService(BaseAddress, Key, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "orders.json"))
         m_osService.Start()
-        My.Settings.ApiUrl = BaseAddress
-        My.Settings.ApiKey = Key
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
