@@ -166,9 +166,8 @@ Public Class Order
     Public Function GetValues(arrExcludeProps As String()) As String
         Dim arrRow As New List(Of String)
         For Each prop As PropertyInfo In Me.GetType().GetProperties()
-            ' Unlike GetHeaders, this overload also skips properties whose value is Nothing, so
-            ' its field count can differ from the header row.
-            If Not arrExcludeProps.Contains(prop.Name) AndAlso prop.GetValue(Me) IsNot Nothing Then
+            ' A Nothing value becomes an empty field, so the fields stay under GetHeaders' columns.
+            If Not arrExcludeProps.Contains(prop.Name) Then
                 arrRow.Add(EscapeField(CStr(prop.GetValue(Me))))
             End If
         Next
@@ -186,7 +185,7 @@ Public Class Order
     Public Function CompareProperty(strValue As String, strProperty As String) As Boolean
         Dim obj = Me.GetType().GetProperties().First(Function(x) x.Name.Equals(strProperty))
         ' Matching ignores case and looks for a substring, so "abc" matches "XABCY".
-        If Not obj Is Nothing AndAlso obj.GetValue(Me).ToString.ToUpper.Contains(strValue.ToUpper) Then
+        If Not obj Is Nothing AndAlso obj.GetValue(Me) IsNot Nothing AndAlso obj.GetValue(Me).ToString.ToUpper.Contains(strValue.ToUpper) Then
             Return True
         End If
         Return False
@@ -197,7 +196,7 @@ Public Class Order
         ' containing the text, and False for an empty list.
         For Each prop As PropertyInfo In Me.GetType().GetProperties()
             If arrProperties.Contains(prop.Name) Then
-                If prop.GetValue(Me).ToString.ToUpper.Contains(strValue.ToUpper) Then
+                If prop.GetValue(Me) IsNot Nothing AndAlso prop.GetValue(Me).ToString.ToUpper.Contains(strValue.ToUpper) Then
                     Return True
                 End If
             End If

@@ -216,9 +216,8 @@ NextRequestSet:
     Public Shared Async Function GetSalesOrders() As Task(Of List(Of SalesOrder))
         Dim lstOrders As New List(Of SalesOrder), dOrders As JsonWrapper.SalesDocuments, dOrderLines As JsonWrapper.SalesDocumentLines
         Dim response1 = GetSalesDocuments()
-        ' Called without paging, so this returns whatever single page the service gives by
-        ' default.
-        Dim response2 = GetSalesDocumentLines()
+        ' Paged, so lines beyond the service's page size are fetched too.
+        Dim response2 = DownloadSalesDocumentLines()
         Dim response3 = GetReservationEntries()
         Dim dictLot As New Dictionary(Of String, JsonWrapper.ReservationEntries.ReservationEntriesLine)
         Await Task.WhenAll(response1, response2, response3)        

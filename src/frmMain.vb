@@ -104,6 +104,9 @@ Public Class frmMain
     End Sub
 
     Private Sub SearchList(strSearch As String)
+        ' Under Mono, a grid scrolled sideways fails to paint once a search leaves it with no
+        ' columns, so the first cell is made current to scroll it back first.
+        If dgOrders.Rows.Count > 0 Then dgOrders.CurrentCell = dgOrders.Rows(0).Cells(0)
         Select Case SearchingMethod
             Case SearchType.Purchase
                 dgOrders.DataSource = New BindingSource(Search(strSearch, NameOf(PurchaseOrder.PurchaseOrderNo), PurchaseOrders), "")
@@ -216,13 +219,13 @@ Public Class frmMain
 
             Await Database.InsertAllPurchaseOrders(dtePurchaseOrders.Result)
             Await Database.InsertAllSalesOrders(dteSalesOrders.Result)
+            Invoke(Sub() Progress = "Sync Complete.")
         Catch ex As Exception
-            Progress = ex.Message
+            Invoke(Sub() Progress = ex.Message)
         Finally
             SyncLock Me
                 m_blnLoadDataBusy = False
             End SyncLock
-            Invoke(Sub() Progress = "Sync Complete.")
         End Try
     End Sub
     Private Sub butSearch_Click(sender As Object, e As EventArgs) Handles butSearch.Click

@@ -100,10 +100,7 @@ Public Class frmSettings
             Using dlgOpen As New OpenFileDialog()
                 dlgOpen.Filter = m_strOpenFilter
                 If (dlgOpen.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
-                    ' Setting the property stores the path immediately, so it stays saved even if
-                    ' the dialog is then closed with Cancel.
-                    Me.LabelFormat = dlgOpen.FileName
-                    txtLabelFormat.Text = Me.LabelFormat
+                    txtLabelFormat.Text = dlgOpen.FileName
                 Else
                     Return
                 End If

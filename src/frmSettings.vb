@@ -2,8 +2,8 @@
 ' label file and the copy count. Each property reads and writes a My.Settings value directly, and
 ' every setter saves the settings at once. On load the fields are filled from these properties and
 ' the installed printers are listed, with the saved one selected. OK copies the fields back
-' through the setters and closes; Cancel only closes. The label button stores its choice as soon
-' as a file is picked, so a later Cancel does not undo it.
+' through the setters and closes; Cancel only closes. The label button puts the picked file in the
+' label box, so it is stored only by OK.
 Public Class frmSettings
     Public Property PrinterName As String
         Get
@@ -123,8 +123,7 @@ Public Class frmSettings
                 fileToOpen.Filter = m_strOpenFilter
                 Dim result As DialogResult = fileToOpen.ShowDialog(Me)
                 If result = DialogResult.OK Then
-                    Me.LabelFormat = fileToOpen.FileName
-                    Me.txtLabelFormat.Text = Me.LabelFormat
+                    Me.txtLabelFormat.Text = fileToOpen.FileName
                 Else
                     ' Cancelling the file dialog leaves the text box and the saved label file
                     ' unchanged.

@@ -1,6 +1,7 @@
 ' Stand-in for the order web service that the label printer syncs from; not the real service.
 ' An HTTP server on this machine that serves each collection of a JSON data file (orders.json)
-' under one base address as {"value": [...]}, honours $top and $skip, answers 401 when the
+' under one base address as {"value": [...]}, honours $top and $skip, sends at most one page of
+' MaxPageSize items, as a service's page size limits an answer, answers 401 when the
 ' Authorization header is not "Basic <key>" and 404 for an unknown path.
 ' Start: mono OrderService.exe <base address ending in "/"> <key> [data file]
 Public Class OrderService
@@ -8,6 +9,7 @@ Public Class OrderService
     Private m_joData As JObject
     Private m_strKey As String
     Private m_strBasePath As String
+    Private Const MaxPageSize As Integer = 200
 
     Public Sub New(strBaseAddress As String, strKey As String, strDataFile As String)
         m_joData = JObject.Parse(File.ReadAllText(strDataFile))
@@ -47,7 +49,7 @@ Public Class OrderService
             Dim lstItems As IEnumerable(Of JToken) = m_joData(strName)
             If hlrRequest.QueryString("$skip") IsNot Nothing Then lstItems = lstItems.Skip(CInt(hlrRequest.QueryString("$skip")))
             If hlrRequest.QueryString("$top") IsNot Nothing Then lstItems = lstItems.Take(CInt(hlrRequest.QueryString("$top")))
-            strBody = New JObject(New JProperty("value", New JArray(lstItems.ToArray()))).ToString()
+            strBody = New JObject(New JProperty("value", New JArray(lstItems.Take(MaxPageSize).ToArray()))).ToString()
         Else
             intStatus = 404
         End If

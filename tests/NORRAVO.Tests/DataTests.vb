@@ -33,4 +33,12 @@ Public Class OrderTests
         Assert.Equal("ETag,SalesOrderNumber,CustomerCode,CustomerName,Description,SalesLineUOM,LotNumber,ExternalDocumentNumber,VariantCode,OrderQuantity,PrintQuantity", soOrder.GetHeaders())
         Assert.Equal("e1,SO1,C1,""Smith, J"",""Say """"5"""" box"",,,,,3,3", soOrder.GetValues())
     End Sub
+
+    <Fact>
+    Public Sub NothingMatchesNoSearchAndStaysAnEmptyFieldWhenPropertiesAreExcluded()
+        Dim soOrder As New SalesOrder("e1", "SO1", "C1", "Smith", "Box", "EA", Nothing, "", "V-RED", 3)
+        Assert.False(soOrder.CompareProperty("lot", "LotNumber"))
+        Assert.True(soOrder.CompareProperties("red", {"LotNumber", "VariantCode"}))
+        Assert.Equal("SO1,C1,Smith,Box,EA,,,V-RED,3,3", soOrder.GetValues({"ETag"}))
+    End Sub
 End Class

@@ -27,10 +27,10 @@ Public Class GridTests
     End Sub
 
     <Fact>
-    Public Sub SyncWithAWrongKeyKeepsTheLocalOrders()
+    Public Sub SyncWithAWrongKeyShowsTheErrorAndKeepsTheLocalOrders()
         ShowSyncedMain().Close()
         My.Settings.ApiKey = "wrong"
-        Using fMain = ShowSyncedMain()
+        Using fMain = ShowSyncedMain("The remote server returned an error: (401) Unauthorized.")
             Assert.Equal(7, fMain.dgOrders.Rows.Count)
         End Using
     End Sub
@@ -66,6 +66,16 @@ Public Class GridTests
             fMain.txtSearch.Text = " "
             fMain.butSearch.PerformClick()
             Assert.Equal(7, fMain.dgOrders.Rows.Count)
+
+            ' A search with no match after the grid scrolled sideways to PrintQuantity still paints.
+            fMain.dgOrders.Height = 120
+            Assert.True(PumpUntil(Function() fMain.dgOrders.DisplayedColumnCount(False) < 10))
+            fMain.dgOrders.CurrentCell = fMain.dgOrders.Rows(1).Cells("PrintQuantity")
+            Assert.True(PumpUntil(Function() fMain.dgOrders.HorizontalScrollingOffset > 0))
+            fMain.txtSearch.Text = "zzz"
+            fMain.butSearch.PerformClick()
+            Assert.Equal(0, fMain.dgOrders.Rows.Count)
+            fMain.dgOrders.DrawToBitmap(New Drawing.Bitmap(200, 120), fMain.dgOrders.ClientRectangle)
         End Using
     End Sub
 

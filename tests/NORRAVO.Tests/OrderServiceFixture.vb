@@ -9,11 +9,15 @@ Public Class OrderServiceFixture
     Private m_osService As Global.OrderService.OrderService
 
     Public Sub New()
+        Me.New(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "orders.json"))
+    End Sub
+
+    Friend Sub New(strDataFile As String)
         Dim tlFree As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         tlFree.Start()
         BaseAddress = "http://localhost:" & CType(tlFree.LocalEndpoint, Net.IPEndPoint).Port & "/api/"
         tlFree.Stop()
-        m_osService = New Global.OrderService.OrderService(BaseAddress, Key, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "orders.json"))
+        m_osService = New Global.OrderService.OrderService(BaseAddress, Key, strDataFile)
         m_osService.Start()
     End Sub
 

@@ -16,7 +16,7 @@ Public Class SettingsTests
     ''' </summary>
     Private Shared Sub WithSettings(subDialog As Action(Of frmSettings))
         Using fMain = ShowForm(Of frmMain)()
-            Assert.True(PumpUntil(Function() fMain.Progress = "Sync Complete."))
+            Assert.True(PumpUntil(Function() SyncEnded(fMain)))
             WithDialog(Of frmSettings)(Sub() fMain.tsmSettings.PerformClick(), subDialog)
         End Using
         My.Settings.Reload()
@@ -63,9 +63,18 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub SettingsCancelSavesNothing()
+        Dim strPicked = Path.Combine(Environment.GetEnvironmentVariable("XDG_DATA_HOME"), "picked.etl")
+        File.WriteAllText(strPicked, "")
         WithSettings(Sub(fSettings)
                          ChangeFields(fSettings)
                          PrinterList(fSettings).Items(0).Selected = True
+                         ' A label file picked with the browse button shows in the label box.
+                         WithDialog(Of Form)(Sub() fSettings.btnLabelFormat.PerformClick(),
+                                             Sub(fOpen)
+                                                 fOpen.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strPicked
+                                                 CType(fOpen.AcceptButton, Button).PerformClick()
+                                             End Sub)
+                         Assert.Equal(strPicked, fSettings.txtLabelFormat.Text)
                          fSettings.btnCancel.PerformClick()
                      End Sub)
         Assert.Equal({"http://localhost:1/", "key", "/labels/box.etl", "2", "Label2"},
@@ -77,7 +86,7 @@ Public Class SettingsTests
         My.Settings.PrinterName = ""
         My.Settings.Save()
         Using fMain = ShowForm(Of frmMain)()
-            Assert.True(PumpUntil(Function() fMain.Progress = "Sync Complete."))
+            Assert.True(PumpUntil(Function() SyncEnded(fMain)))
         End Using
         My.Settings.Reload()
         Assert.Equal("Label1", My.Settings.PrinterName)

@@ -9,7 +9,7 @@ Public Class StartTests
         Dim fMain = OpenForm(Of frmMain)()
         Assert.Equal("Label Printer", fMain.Text)
         Assert.True(PumpUntil(Function() Not fSplash.Visible))
-        PumpUntil(Function() fMain.Progress = "Sync Complete.")
+        PumpUntil(Function() SyncEnded(fMain))
         fMain.Close()
         Assert.True(PumpUntil(Function() fSplash.IsDisposed))
     End Sub

@@ -35,6 +35,17 @@ Public Class SyncTests
     End Function
 
     <Fact>
+    Public Async Function SalesLinesBeyondTheServicesPageSizeAreAllFetched() As Task
+        Dim strDataFile = Path.Combine(Environment.GetEnvironmentVariable("XDG_DATA_HOME"), "many-lines.json")
+        File.WriteAllText(strDataFile, "{""salesDocuments"": [{""number"": ""SO9""}], ""Reservation_Entries"": [], ""salesDocumentLines"": [" &
+                          String.Join(",", Enumerable.Range(1, 250).Select(Function(i) "{""@odata.etag"": ""L" & i & """, ""documentNumber"": ""SO9""}")) & "]}")
+        Using osMany As New OrderServiceFixture(strDataFile)
+            My.Settings.ApiUrl = osMany.BaseAddress
+            Assert.Equal(250, (Await RestApi.GetSalesOrders()).Count)
+        End Using
+    End Function
+
+    <Fact>
     Public Async Function TopAndSkipReachTheServer() As Task
         Dim dLines = Await RestApi.GetSalesDocumentLines(2, 1)
         Assert.Equal({"W/""S-2001-20000""", "W/""S-2001-30000"""}, dLines.Items.Select(Function(i) i.ODataETag))

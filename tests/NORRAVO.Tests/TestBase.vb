@@ -57,17 +57,23 @@ Public MustInherit Class TestBase
         Return True
     End Function
 
+    Protected Shared Function SyncEnded(fMain As frmMain) As Boolean
+        Return Not {"", "Syncing Orders..."}.Contains(fMain.Progress)
+    End Function
+
     ''' <summary>
-    ''' Shows a new frmMain, waits for its first sync and refreshes the grid from the database.
+    ''' Shows a new frmMain, waits for its first sync to end and refreshes the grid from the
+    ''' database; the sync's message must then read strProgress.
     ''' </summary>
-    Protected Shared Function ShowSyncedMain() As frmMain
+    Protected Shared Function ShowSyncedMain(Optional strProgress As String = "Sync Complete.") As frmMain
         Dim fMain = ShowForm(Of frmMain)()
-        Assert.True(PumpUntil(Function() fMain.Progress = "Sync Complete." AndAlso fMain.PrintingEnabled), fMain.Progress)
+        Assert.True(PumpUntil(Function() SyncEnded(fMain) AndAlso fMain.PrintingEnabled), fMain.Progress)
         ' Load may have read the database while the sync was between its deletes and inserts, so
         ' the refresh must have bound a new list before the test goes on.
         Dim objLoaded = fMain.dgOrders.DataSource
         fMain.tsmRefresh.PerformClick()
         Assert.True(PumpUntil(Function() fMain.dgOrders.DataSource IsNot objLoaded AndAlso fMain.dgOrders.Rows.Count = 7))
+        Assert.Equal(strProgress, fMain.Progress)
         Return fMain
     End Function
 
@@ -83,7 +89,7 @@ Public MustInherit Class TestBase
     End Function
 
     Protected Shared Function OpenForm(Of T As Form)() As T
-        Return Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+        Return Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) f.Visible)
     End Function
 
     ''' <summary>
