@@ -136,30 +136,30 @@ Public Class RestApi
         Return dOrders        
     End Function
     Public Shared Async Function GetPurchaseDocumentLines() As Task(Of JsonWrapper.PurchaseDocumentsLines)
-        Dim dOrders As New JsonWrapper.PurchaseDocumentsLines, strAuth As String        
-        strAuth = Await GetAuth(My.Settings.ApiUrl & "purchaseDocumentLines", My.Settings.ApiKey)
-        If strAuth IsNot Nothing Then dOrders = JsonConvert.DeserializeObject(Of JsonWrapper.PurchaseDocumentsLines)(strAuth)        
+        Dim dOrders As New JsonWrapper.PurchaseDocumentsLines, strData As String        
+        strData = Await GetAuth(My.Settings.ApiUrl & "purchaseDocumentLines", My.Settings.ApiKey)
+        If strData IsNot Nothing Then dOrders = JsonConvert.DeserializeObject(Of JsonWrapper.PurchaseDocumentsLines)(strData)        
         Return dOrders
     End Function
     Public Shared Async Function GetSalesDocuments() As Task(Of JsonWrapper.SalesDocuments)
-        Dim dOrders As New JsonWrapper.SalesDocuments, strAuth As String        
-        strAuth = Await GetAuth(My.Settings.ApiUrl & "salesDocuments", My.Settings.ApiKey)
-        If strAuth IsNot Nothing Then dOrders = JsonConvert.DeserializeObject(Of JsonWrapper.SalesDocuments)(strAuth)        
+        Dim dOrders As New JsonWrapper.SalesDocuments, strData As String        
+        strData = Await GetAuth(My.Settings.ApiUrl & "salesDocuments", My.Settings.ApiKey)
+        If strData IsNot Nothing Then dOrders = JsonConvert.DeserializeObject(Of JsonWrapper.SalesDocuments)(strData)        
         Return dOrders        
     End Function
     Public Shared Async Function GetSalesDocumentLines(Optional intLimit As Integer = -1, Optional intSkip As Integer = -1) As Task(Of JsonWrapper.SalesDocumentLines)
-        Dim dOrderLines As New JsonWrapper.SalesDocumentLines, strAuth As String, nvcQuery As New NameValueCollection()
+        Dim dOrderLines As New JsonWrapper.SalesDocumentLines, strData As String, nvcQuery As New NameValueCollection()
         ' A negative value leaves the parameter out; 0 is sent as $top=0.
         If intLimit >= 0 Then nvcQuery.Add("$top", intLimit.ToString)
         If intSkip >= 0 Then nvcQuery.Add("$skip", intSkip.ToString)
-        strAuth = Await GetAuth(My.Settings.ApiUrl & "salesDocumentLines", My.Settings.ApiKey, nvcQuery)                
-        If strAuth IsNot Nothing Then dOrderLines = JsonConvert.DeserializeObject(Of JsonWrapper.SalesDocumentLines)(strAuth)        
+        strData = Await GetAuth(My.Settings.ApiUrl & "salesDocumentLines", My.Settings.ApiKey, nvcQuery)                
+        If strData IsNot Nothing Then dOrderLines = JsonConvert.DeserializeObject(Of JsonWrapper.SalesDocumentLines)(strData)        
         Return dOrderLines
     End Function
     Public Shared Async Function GetReservationEntries() As Task(Of JsonWrapper.ReservationEntries)
-        Dim dOrderLotNo As New JsonWrapper.ReservationEntries, strAuth As String        
-        strAuth = Await GetAuth(My.Settings.ApiUrl & "Reservation_Entries", My.Settings.ApiKey)        
-        If strAuth IsNot Nothing Then dOrderLotNo = JsonConvert.DeserializeObject(Of JsonWrapper.ReservationEntries)(strAuth)
+        Dim dOrderLotNo As New JsonWrapper.ReservationEntries, strData As String        
+        strData = Await GetAuth(My.Settings.ApiUrl & "Reservation_Entries", My.Settings.ApiKey)        
+        If strData IsNot Nothing Then dOrderLotNo = JsonConvert.DeserializeObject(Of JsonWrapper.ReservationEntries)(strData)
         Return dOrderLotNo
     End Function
     Public Shared Async Function GetPurchaseOrders() As Task(Of List(Of PurchaseOrder))
