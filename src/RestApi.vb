@@ -164,13 +164,13 @@ Public Class RestApi
     End Function
     Public Shared Async Function GetPurchaseOrders() As Task(Of List(Of PurchaseOrder))
         Dim lstOrders As New List(Of PurchaseOrder), dOrders As JsonWrapper.PurchaseDocuments, dOrderLines As JsonWrapper.PurchaseDocumentsLines
-        Dim response1 = GetPurchaseDocuments()
-        Dim response2 = GetPurchaseDocumentLines()
+        Dim tskDocuments = GetPurchaseDocuments()
+        Dim tskDocumentLines = GetPurchaseDocumentLines()
         ' All requests are started before awaiting, so they run concurrently. Reading Result after
         ' WhenAll does not block, and a failure in either request surfaces here.
-        Await Task.WhenAll(response1, response2)
-        dOrders = response1.Result
-        dOrderLines = response2.Result
+        Await Task.WhenAll(tskDocuments, tskDocumentLines)
+        dOrders = tskDocuments.Result
+        dOrderLines = tskDocumentLines.Result
         ' Inner join: headers with no lines and lines with no header are dropped, and each line
         ' gives one order. Sorting by DocumentNo is stable, so lines of one document keep their
         ' response order.
@@ -215,26 +215,26 @@ NextRequestSet:
     End Function
     Public Shared Async Function GetSalesOrders() As Task(Of List(Of SalesOrder))
         Dim lstOrders As New List(Of SalesOrder), dOrders As JsonWrapper.SalesDocuments, dOrderLines As JsonWrapper.SalesDocumentLines
-        Dim response1 = GetSalesDocuments()
+        Dim tskDocuments = GetSalesDocuments()
         ' Paged, so lines beyond the service's page size are fetched too.
-        Dim response2 = DownloadSalesDocumentLines()
-        Dim response3 = GetReservationEntries()
+        Dim tskDocumentLines = DownloadSalesDocumentLines()
+        Dim tskReservationEntries = GetReservationEntries()
         Dim dictLot As New Dictionary(Of String, JsonWrapper.ReservationEntries.ReservationEntriesLine)
-        Await Task.WhenAll(response1, response2, response3)        
-        For Each oLotNo As JsonWrapper.ReservationEntries.ReservationEntriesLine In response3.Result.Items
+        Await Task.WhenAll(tskDocuments, tskDocumentLines, tskReservationEntries)        
+        For Each oLotNo As JsonWrapper.ReservationEntries.ReservationEntriesLine In tskReservationEntries.Result.Items
             ' Only the first reservation entry per SourceID is kept; later lots for the same
             ' source are ignored.
             If Not dictLot.ContainsKey(oLotNo.SourceID) Then dictLot.Add(oLotNo.SourceID, oLotNo)
         Next
-        dOrders = response1.Result
-        dOrderLines = response2.Result
+        dOrders = tskDocuments.Result
+        dOrderLines = tskDocumentLines.Result
         Dim collJoinedSOrders =
-            From dHeader In dOrders.Documents Join pliItem In dOrderLines.Items On dHeader.DocumentNo Equals pliItem.DocumentNo
-                Select dHeader, pliItem Order By dHeader.DocumentNo
+            From dHeader In dOrders.Documents Join sliItem In dOrderLines.Items On dHeader.DocumentNo Equals sliItem.DocumentNo
+                Select dHeader, sliItem Order By dHeader.DocumentNo
 
         ' The lot is looked up by the header's DocumentNo, so every line of a document gets the
         ' same lot, or "" when it has no reservation. Null text fields become "".
-        lstOrders = collJoinedSOrders.Select(Function(a) New SalesOrder(a.pliItem.ODataETag, If(a.dHeader.DocumentNo, ""), If(a.dHeader.SellToCustomerNumber, ""), If(a.dHeader.SellToCustomerName, ""), If(a.pliItem.Description, ""), If(a.pliItem.SalesLineUOM, ""), If(dictLot.ContainsKey(a.dHeader.DocumentNo), dictLot.Item(a.dHeader.DocumentNo).LotNo, ""), If(a.dHeader.ExternalDocumentNumber, ""), If(a.pliItem.VariantCode, ""), a.pliItem.Quantity)).ToList
+        lstOrders = collJoinedSOrders.Select(Function(a) New SalesOrder(a.sliItem.ODataETag, If(a.dHeader.DocumentNo, ""), If(a.dHeader.SellToCustomerNumber, ""), If(a.dHeader.SellToCustomerName, ""), If(a.sliItem.Description, ""), If(a.sliItem.SalesLineUOM, ""), If(dictLot.ContainsKey(a.dHeader.DocumentNo), dictLot.Item(a.dHeader.DocumentNo).LotNo, ""), If(a.dHeader.ExternalDocumentNumber, ""), If(a.sliItem.VariantCode, ""), a.sliItem.Quantity)).ToList
         Return lstOrders        
     End Function    
     Public Shared Async Function GetAuth(strUri As String, strAuth As String, Optional nvcQuery As NameValueCollection = Nothing) As Task(Of String)
