@@ -120,7 +120,7 @@ Public Class RestApi
     End Class    
     Private Class PurchaseOrders
         Public PurchaseDocumentList As JsonWrapper.PurchaseDocuments
-        Public PurchaseDocumentLineList As JsonWrapper.PurchaseDocuments
+        Public PurchaseDocumentLineList As JsonWrapper.PurchaseDocumentsLines
     End Class
     Private Class SalesOrders
         Public SalesDocumentList As JsonWrapper.SalesDocuments
