@@ -177,15 +177,15 @@ Public Class Order
     Public Sub SetValue(strProperty As String, obj As Object)
         ' Name matching is exact and case-sensitive. First throws when no property has that name,
         ' and obj must fit the property's type.
-        Dim SingleOrDefault = Me.GetType().GetProperties().First(Function(x) x.Name.Equals(strProperty))
-        If SingleOrDefault IsNot Nothing Then SingleOrDefault.SetValue(Me, obj)
+        Dim prop = Me.GetType().GetProperties().First(Function(x) x.Name.Equals(strProperty))
+        If prop IsNot Nothing Then prop.SetValue(Me, obj)
     End Sub
 
 
     Public Function CompareProperty(strValue As String, strProperty As String) As Boolean
-        Dim obj = Me.GetType().GetProperties().First(Function(x) x.Name.Equals(strProperty))
+        Dim prop = Me.GetType().GetProperties().First(Function(x) x.Name.Equals(strProperty))
         ' Matching ignores case and looks for a substring, so "abc" matches "XABCY".
-        If Not obj Is Nothing AndAlso obj.GetValue(Me) IsNot Nothing AndAlso obj.GetValue(Me).ToString.ToUpper.Contains(strValue.ToUpper) Then
+        If Not prop Is Nothing AndAlso prop.GetValue(Me) IsNot Nothing AndAlso prop.GetValue(Me).ToString.ToUpper.Contains(strValue.ToUpper) Then
             Return True
         End If
         Return False
