@@ -206,19 +206,19 @@ Public Class frmMain
 
         Invoke(Sub() Progress = "Syncing Orders...")
         Try
-            Dim dtePurchaseOrders = RestApi.GetPurchaseOrders
-            Dim dteSalesOrders = RestApi.GetSalesOrders
+            Dim tskPurchaseOrders = RestApi.GetPurchaseOrders
+            Dim tskSalesOrders = RestApi.GetSalesOrders
             ' Both downloads must finish before anything is deleted, so a failed fetch throws here
             ' and leaves the previous local data in place.
-            Await Task.WhenAll(dtePurchaseOrders, dteSalesOrders)
+            Await Task.WhenAll(tskPurchaseOrders, tskSalesOrders)
 
             ' Between these deletes and the inserts below, the tables are empty, so a read of the
             ' local database in that window finds no orders.
             Await Database.DeleteAllPurchaseOrders
             Await Database.DeleteAllSalesOrders
 
-            Await Database.InsertAllPurchaseOrders(dtePurchaseOrders.Result)
-            Await Database.InsertAllSalesOrders(dteSalesOrders.Result)
+            Await Database.InsertAllPurchaseOrders(tskPurchaseOrders.Result)
+            Await Database.InsertAllSalesOrders(tskSalesOrders.Result)
             Invoke(Sub() Progress = "Sync Complete.")
         Catch ex As Exception
             Invoke(Sub() Progress = ex.Message)
