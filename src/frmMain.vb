@@ -143,7 +143,6 @@ Public Class frmMain
     Public Sub Print(strExLabelFilePath As String, strArgs As String, lstValues As Object)
         File.Create(m_strDataSourceCSV).Dispose()
         Dim OutputCSV As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(m_strDataSourceCSV, False)
-        Dim dtNow As Date = Date.Now
         ' An empty list leaves an empty CSV and does not start the label program.
         If lstValues.Count > 0 Then
             ' The header comes from the first row, so every row is expected to share its column
