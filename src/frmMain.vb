@@ -243,11 +243,11 @@ Public Class frmMain
 
     Private Sub butPrint_Click(sender As Object, e As EventArgs) Handles butPrint.Click
         Try
-            Dim lngQuantity As Int32 = 1
+            Dim intQuantity As Integer = 1
             ' Copies come from repeated CSV rows, so the count passed to the label program stays
             ' 1.
             Dim strArgs As String = "/F=""" & LabelFormat &
-            """ /D=""" & m_strDataSourceCSV & """ /PRN=""" & PrinterName & """ /C=""" & lngQuantity.ToString & """ /P"
+            """ /D=""" & m_strDataSourceCSV & """ /PRN=""" & PrinterName & """ /C=""" & intQuantity.ToString & """ /P"
             Select Case SearchingMethod
                 Case SearchType.Purchase
                     Print(ExLabelFilePath, strArgs, dgOrders.DataSource)
